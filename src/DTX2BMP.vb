@@ -19,7 +19,7 @@ Public Class DTX2BMP
     Private Sub DTX2BMP_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         SystemDrive = Application.StartupPath
-        If SystemDrive.EndsWith("\") = False Then SystemDrive &= "\"
+        If SystemDrive.EndsWith(System.IO.Path.DirectorySeparatorChar) = False Then SystemDrive &= System.IO.Path.DirectorySeparatorChar
         DataDrive = SystemDrive
 
         btnConvert.Enabled = False
@@ -57,10 +57,10 @@ Public Class DTX2BMP
 
             LoadFile = dlgLoad.FileName
             txtLoad.Text = LoadFile
-            ' U keeps the folder without a trailing backslash and T keeps the file name; both
+            ' U keeps the folder without a trailing separator and T keeps the file name; both
             ' become the next dialog's defaults.
-            U = LoadFile.Substring(0, LoadFile.LastIndexOf("\"))
-            T = LoadFile.Substring(LoadFile.LastIndexOf("\") + 1)
+            U = LoadFile.Substring(0, LoadFile.LastIndexOf(System.IO.Path.DirectorySeparatorChar))
+            T = LoadFile.Substring(LoadFile.LastIndexOf(System.IO.Path.DirectorySeparatorChar) + 1)
 
             Dim NewFile As String
             ' The source name with its extension replaced, e.g. I001.dtx becomes I001.bmp.
@@ -80,7 +80,7 @@ Public Class DTX2BMP
 
                 SaveFile = dlgSave.FileName
                 txtSave.Text = SaveFile
-                V = SaveFile.Substring(0, SaveFile.LastIndexOf("\"))
+                V = SaveFile.Substring(0, SaveFile.LastIndexOf(System.IO.Path.DirectorySeparatorChar))
 
                 ' Convert is enabled only after both paths have been chosen.
                 btnConvert.Enabled = True
