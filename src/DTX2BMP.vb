@@ -63,8 +63,8 @@ Public Class DTX2BMP
             T = LoadFile.Substring(LoadFile.LastIndexOf(System.IO.Path.DirectorySeparatorChar) + 1)
 
             Dim NewFile As String
-            ' The source name with its extension replaced, e.g. I001.dtx becomes I001.bmp.
-            NewFile = T.Substring(0, T.LastIndexOf(".")) & ".bmp"
+            ' The source name with its extension replaced (or added), e.g. I001.dtx becomes I001.bmp.
+            NewFile = System.IO.Path.ChangeExtension(T, ".bmp")
 
 
             ' 新規ファイルのパス
@@ -103,7 +103,13 @@ Public Class DTX2BMP
         Dim bmpData As System.IO.Stream
 
         bmpData = System.IO.File.Open(LoadFile, System.IO.FileMode.Open)
-        Dim newData As System.IO.Stream = System.IO.File.Open(SaveFile, System.IO.FileMode.Create)
+        Dim newData As System.IO.Stream
+        Try
+            newData = System.IO.File.Open(SaveFile, System.IO.FileMode.Create)
+        Catch
+            bmpData.Close()
+            Throw
+        End Try
         totSize = bmpData.Length
 
 
@@ -149,7 +155,10 @@ Public Class DTX2BMP
 
     Private Sub btnDisplay_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDisplay.Click
 
-        Me.picDisplay.Image = New System.Drawing.Bitmap(SaveFile)
+        ' The BMP is read whole, so SaveFile is not held open; the picture shown before is released.
+        Dim shown As System.Drawing.Image = Me.picDisplay.Image
+        Me.picDisplay.Image = New System.Drawing.Bitmap(New System.IO.MemoryStream(System.IO.File.ReadAllBytes(SaveFile)))
+        If shown IsNot Nothing Then shown.Dispose()
 
         btnDisplay.Enabled = False
         btnSelect.Focus()

@@ -142,6 +142,13 @@ Public Class DTX2BMPTests
         Dim shown = CType(Form.picDisplay.Image, Bitmap)
         Assert.Equal(New Size(120, 60), shown.Size)
         Assert.Equal(Color.Red.ToArgb(), shown.GetPixel(60, 30).ToArgb())
+        ' The shown file is not held: it is converted again (replacing it, as if asked) and shown anew;
+        ' the picture shown before is released.
+        Form.dlgSave.OverwritePrompt = False
+        Convert(WriteDtx(BmpBytes(30, 20)))
+        Form.btnDisplay.PerformClick()
+        Assert.Equal(New Size(30, 20), Form.picDisplay.Image.Size)
+        Assert.Throws(Of ArgumentException)(Function() shown.Width)
     End Sub
 
     <Fact>
