@@ -9,9 +9,9 @@ Public Class DTX2BMP
     Public LoadFile As String             ' 元ファイルのパス
     Public SaveFile As String             ' 新規ファイルのパス
 
-    Public T As String                    ' 前回の元ファイル名
-    Public U As String                    ' 前回の元フォルダ
-    Public V As String                    ' 前回の新規フォルダ
+    Public LastLoadName As String         ' 前回の元ファイル名
+    Public LastLoadFolder As String       ' 前回の元フォルダ
+    Public LastSaveFolder As String       ' 前回の新規フォルダ
 
 
     ' フォームロードルーチン
@@ -25,9 +25,9 @@ Public Class DTX2BMP
         btnConvert.Enabled = False
         btnDisplay.Enabled = False
 
-        T = "*.dtx"
-        U = SystemDrive
-        V = SystemDrive
+        LastLoadName = "*.dtx"
+        LastLoadFolder = SystemDrive
+        LastSaveFolder = SystemDrive
 
     End Sub
 
@@ -50,21 +50,21 @@ Public Class DTX2BMP
         dlgLoad.DefaultExt = ".dtx"
         dlgLoad.Filter = "DTX FILES (I*.DTX)|I*.dtx|ALL FILES (*.*)|*.*"
         dlgLoad.FilterIndex = 1
-        dlgLoad.InitialDirectory = U
-        dlgLoad.FileName = T
+        dlgLoad.InitialDirectory = LastLoadFolder
+        dlgLoad.FileName = LastLoadName
 
         If dlgLoad.ShowDialog = DialogResult.OK Then
 
             LoadFile = dlgLoad.FileName
             txtLoad.Text = LoadFile
-            ' U keeps the folder without a trailing separator and T keeps the file name; both
-            ' become the next dialog's defaults.
-            U = LoadFile.Substring(0, LoadFile.LastIndexOf(System.IO.Path.DirectorySeparatorChar))
-            T = LoadFile.Substring(LoadFile.LastIndexOf(System.IO.Path.DirectorySeparatorChar) + 1)
+            ' LastLoadFolder keeps the folder without a trailing separator and LastLoadName keeps
+            ' the file name; both become the next dialog's defaults.
+            LastLoadFolder = LoadFile.Substring(0, LoadFile.LastIndexOf(System.IO.Path.DirectorySeparatorChar))
+            LastLoadName = LoadFile.Substring(LoadFile.LastIndexOf(System.IO.Path.DirectorySeparatorChar) + 1)
 
             Dim NewFile As String
             ' The source name with its extension replaced (or added), e.g. I001.dtx becomes I001.bmp.
-            NewFile = System.IO.Path.ChangeExtension(T, ".bmp")
+            NewFile = System.IO.Path.ChangeExtension(LastLoadName, ".bmp")
 
 
             ' 新規ファイルのパス
@@ -73,14 +73,14 @@ Public Class DTX2BMP
             dlgSave.DefaultExt = ".bmp"
             dlgSave.Filter = "BMP FILES (I*.BMP)|I*.bmp|ALL FILES (*.*)|*.*"
             dlgSave.FilterIndex = 1
-            dlgSave.InitialDirectory = V
+            dlgSave.InitialDirectory = LastSaveFolder
             dlgSave.FileName = NewFile
 
             If dlgSave.ShowDialog = DialogResult.OK Then
 
                 SaveFile = dlgSave.FileName
                 txtSave.Text = SaveFile
-                V = SaveFile.Substring(0, SaveFile.LastIndexOf(System.IO.Path.DirectorySeparatorChar))
+                LastSaveFolder = SaveFile.Substring(0, SaveFile.LastIndexOf(System.IO.Path.DirectorySeparatorChar))
 
                 ' Convert is enabled only after both paths have been chosen.
                 btnConvert.Enabled = True

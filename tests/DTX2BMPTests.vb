@@ -97,7 +97,7 @@ Public Class DTX2BMPTests
         Assert.Equal("I001.bmp", offered(1))
         Assert.Equal(source, Form.txtLoad.Text)
         Assert.Equal(target, Form.txtSave.Text)
-        Assert.Equal({Folder, Folder}, {Form.U, Form.V})
+        Assert.Equal({Folder, Folder}, {Form.LastLoadFolder, Form.LastSaveFolder})
         Assert.True(Form.btnConvert.Enabled)
     End Sub
 
