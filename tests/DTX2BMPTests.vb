@@ -1,4 +1,4 @@
-' The jobs, through the DTX2BMP form as the program joins it; WinForms needs a display (Xvfb).
+' Drives the DTX2BMP form as the program runs it; WinForms needs a display (Xvfb).
 Public Class DTX2BMPTests
     Implements IDisposable
 
